@@ -46,7 +46,7 @@ Public Class winmm
     Private Execlusive() As Byte = {&HF0, &H7E, &H7F, &H9, &H1, &HF7}
 
     Public Sub New()
-        Dim pData As UInt32
+        Dim pData As IntPtr
         Dim ghMem As GCHandle
         Dim RC As Long
 
@@ -101,7 +101,7 @@ Public Class winmm
     End Sub
 
     Private Structure MIDIHDR
-        Dim lpData As UInt32
+        Dim lpData As IntPtr
         Dim dwBufferLength As UInt32
         Dim dwBytesRecorded As UInt32
         Dim dwUser As UInt32
