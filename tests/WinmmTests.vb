@@ -48,4 +48,23 @@ Public Class WinmmTests
         Assert.Equal({"midiOutShortMsg 007BB0", "midiOutReset", "midiOutUnprepareHeader", "midiOutClose"}, SentAfterOpening())
     End Sub
 
+    <Fact>
+    Public Sub Form1PlaysEachPitchInTurnUntilStopped()
+        Dim Form As New Form1()
+        Form.Show()
+        CType(Form.Controls("TempoUpDown"), NumericUpDown).Value = 300
+        CType(Form.Controls("PitchMinUpDown"), NumericUpDown).Value = 60
+        CType(Form.Controls("PitchMaxUpDown"), NumericUpDown).Value = 61
+        CType(Form.Controls("PlayButton"), Button).PerformClick()
+        Dim Until As Date = Now.AddSeconds(10)
+        Do While File.ReadAllLines(LogFile).Count(Function(Line) Line.EndsWith("90")) < 3 AndAlso Now < Until
+            Application.DoEvents()
+        Loop
+        CType(Form.Controls("StopButton"), Button).PerformClick()
+        Form.Close()
+        Assert.Equal({"midiOutShortMsg 007BB0", "midiOutShortMsg 7F3C90", "midiOutShortMsg 007BB0", "midiOutShortMsg 7F3D90",
+            "midiOutShortMsg 007BB0", "midiOutShortMsg 7F3C90", "midiOutShortMsg 007BB0",
+            "midiOutShortMsg 007BB0", "midiOutReset", "midiOutUnprepareHeader", "midiOutClose"}, SentAfterOpening())
+    End Sub
+
 End Class
