@@ -40,6 +40,10 @@ Public Class winmm
     Private hMIDI As UInt32
     Private MIDIHeader As MIDIHDR
     ''' <summary>
+    ''' Pins Execlusive while the driver may read it, until the header is unprepared in Dispose.
+    ''' </summary>
+    Private ghMem As GCHandle
+    ''' <summary>
     ''' System-exclusive message framed by F0 and F7, so it must go through midiOutLongMsg rather
     ''' than midiOutShortMsg.
     ''' </summary>
@@ -47,7 +51,6 @@ Public Class winmm
 
     Public Sub New()
         Dim pData As IntPtr
-        Dim ghMem As GCHandle
         Dim RC As Long
 
         Dim rcx As UInt32 = midiOutOpen(hMIDI, MIDIMAPPER, 0, 0, 0)
@@ -75,8 +78,6 @@ Public Class winmm
 
         RC = midiOutPrepareHeader(hMIDI, MIDIHeader, MIDIHDR_SIZE)
 
-        ghMem.Free
-
         RC = midiOutLongMsg(hMIDI, MIDIHeader, MIDIHDR_SIZE)
 
 #If True Then
@@ -96,6 +97,7 @@ Public Class winmm
         ' midiOutReset returns any pending buffer, so the header can be unprepared before the
         ' handle closes.
         RC = midiOutUnprepareHeader(hMIDI, MIDIHeader, MIDIHDR_SIZE)
+        ghMem.Free
         RC = midiOutClose(hMIDI)
 
     End Sub
