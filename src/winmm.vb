@@ -50,13 +50,10 @@ Public Class winmm
     Private Execlusive() As Byte = {&HF0, &H7E, &H7F, &H9, &H1, &HF7}
 
     Public Sub New()
-        Dim pData As IntPtr
-        Dim RC As Long
 
-        Dim rcx As UInt32 = midiOutOpen(hMIDI, MIDIMAPPER, 0, 0, 0)
+        midiOutOpen(hMIDI, MIDIMAPPER, 0, 0, 0)
         ghMem = GCHandle.Alloc(Execlusive, GCHandleType.Pinned)
-        pData = ghMem.AddrOfPinnedObject()
-        MIDIHeader.lpData = pData
+        MIDIHeader.lpData = ghMem.AddrOfPinnedObject()
         ' UBound is 5 for six bytes, so the length is 5 + 1 = 6.
         MIDIHeader.dwBufferLength = UBound(Execlusive) + 1
         MIDIHeader.dwBytesRecorded = 0
@@ -76,9 +73,9 @@ Public Class winmm
         MIDIHeader.dwReserved7 = 0
 
 
-        RC = midiOutPrepareHeader(hMIDI, MIDIHeader, MIDIHDR_SIZE)
+        midiOutPrepareHeader(hMIDI, MIDIHeader, MIDIHDR_SIZE)
 
-        RC = midiOutLongMsg(hMIDI, MIDIHeader, MIDIHDR_SIZE)
+        midiOutLongMsg(hMIDI, MIDIHeader, MIDIHDR_SIZE)
 
 #If True Then
         Application.DoEvents()
@@ -92,13 +89,12 @@ Public Class winmm
         ' Silences sounding notes before the device is reset.
         NoteOff()
 
-        Dim RC As Long
         midiOutReset(hMIDI)
         ' midiOutReset returns any pending buffer, so the header can be unprepared before the
         ' handle closes.
-        RC = midiOutUnprepareHeader(hMIDI, MIDIHeader, MIDIHDR_SIZE)
+        midiOutUnprepareHeader(hMIDI, MIDIHeader, MIDIHDR_SIZE)
         ghMem.Free
-        RC = midiOutClose(hMIDI)
+        midiOutClose(hMIDI)
 
     End Sub
 
