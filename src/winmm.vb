@@ -18,10 +18,10 @@ Public Class winmm
     Private Overloads Shared Function midiOutUnprepareHeader(ByVal hmo As UInt32, ByRef lpMidiOutHdr As MIDIHDR, ByVal cbMidiOutHdr As UInt32) As UInt32
     End Function
     <DllImport("winmm.dll", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> _
-    Private Overloads Shared Function midiOutLongMsg(ByVal lphmo As UInt32, ByRef lpMidiOutHdr As MIDIHDR, ByVal cbMidiOutHdr As UInt32) As UInt32
+    Private Overloads Shared Function midiOutLongMsg(ByVal hmo As UInt32, ByRef lpMidiOutHdr As MIDIHDR, ByVal cbMidiOutHdr As UInt32) As UInt32
     End Function
     <DllImport("winmm.dll", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> _
-    Private Overloads Shared Function midiOutShortMsg(ByVal hmo As UInt32, ByVal dgMsg As UInt32) As UInt32
+    Private Overloads Shared Function midiOutShortMsg(ByVal hmo As UInt32, ByVal dwMsg As UInt32) As UInt32
     End Function
     <DllImport("winmm.dll", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> _
     Private Overloads Shared Function midiOutReset(ByVal hmo As UInt32) As UInt32
